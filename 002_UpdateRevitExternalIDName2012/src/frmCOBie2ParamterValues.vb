@@ -73,7 +73,7 @@ Public Class frmCOBie2ParamterValues
             chkOverwriteTypeCategory.Enabled = False
         End If
     End Sub
-    Private Sub chkUpdateRevitExtObject_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkUpdateRevitExtObject_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUpdateRevitExtObject.CheckedChanged
         If chkUpdateRevitExtObject.Checked = True Then
             chkOverwriteRevitExtObject.Enabled = True
         Else
