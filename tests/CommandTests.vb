@@ -58,17 +58,21 @@ Public Class CommandTests
             End Sub)
     End Sub
 
+    ' The second model has no creators yet, so the first entry starts the list.
     <Fact>
     Public Sub LeavingCreatedByAddsItsTrimmedLowerCaseAddress()
-        Dim run As New CommandRun(CommandRun.SampleModel,
-            Sub(frm)
-                Dim cmb As ComboBox = CommandRun.Control(Of ComboBox)(frm, "cmbCreatedBy")
-                cmb.SelectedIndex = -1
-                cmb.Text = "  Carl@Example.COM "
-                CommandRun.Leave(frm, "cmbCreatedBy")
-                Assert.Equal("carl@example.com", cmb.Text)
-                Assert.Contains("carl@example.com", cmb.Items.Cast(Of Object)().Select(Function(item) cmb.GetItemText(item)))
-            End Sub)
+        Dim noCreators As String = CommandRun.SampleModel.Replace("| COBieCreatedBy=bob@example.com", "").Replace("COBieCreatedBy="" Ann.Lee@Example.COM "" |", "")
+        For Each model As String In {CommandRun.SampleModel, noCreators}
+            Dim run As New CommandRun(model,
+                Sub(frm)
+                    Dim cmb As ComboBox = CommandRun.Control(Of ComboBox)(frm, "cmbCreatedBy")
+                    cmb.SelectedIndex = -1
+                    cmb.Text = "  Carl@Example.COM "
+                    CommandRun.Leave(frm, "cmbCreatedBy")
+                    Assert.Equal("carl@example.com", cmb.Text)
+                    Assert.Contains("carl@example.com", cmb.Items.Cast(Of Object)().Select(Function(item) cmb.GetItemText(item)))
+                End Sub)
+        Next
     End Sub
 
     <Fact>
