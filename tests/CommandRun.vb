@@ -11,7 +11,7 @@ Public Class CommandRun
     Public Doc As Document
     Public Result As Result
     Public Message As String = ""
-    Public DialogShown As Boolean
+    Public Dialog As Form
 
     ' onDialog works the shown dialog; the dialog is then closed with its Close button.
     Public Sub New(ByVal model As String, ByVal onDialog As Action(Of Form))
@@ -25,7 +25,6 @@ Public Class CommandRun
                                    Dim frm As Form = Application.OpenForms.OfType(Of frmCOBie2ParamterValues)().FirstOrDefault()
                                    If frm Is Nothing Then Return
                                    timer.Stop()
-                                   DialogShown = True
                                    Try
                                        onDialog(frm)
                                    Catch ex As Exception
@@ -33,7 +32,7 @@ Public Class CommandRun
                                    End Try
                                    Click(frm, "btnClose")
                                    If frm.Visible AndAlso failure Is Nothing Then failure = New Exception("Close left the dialog open")
-                                   frm.Dispose()
+                                   Dialog = frm
                                End Sub
         timer.Start()
         Result = New clsMain().Execute(New ExternalCommandData(New UIApplication(app)), Message, New ElementSet())

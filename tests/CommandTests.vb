@@ -15,6 +15,7 @@ Public Class CommandTests
             End Sub)
 
         Assert.Equal(Autodesk.Revit.UI.Result.Succeeded, run.Result)
+        Assert.True(run.Dialog.IsDisposed)
         Assert.InRange(Date.Now - CDate(createdOn), TimeSpan.Zero, TimeSpan.FromMinutes(1))
         Assert.Equal(CommandRun.VersionName, extSystem)
         Assert.Equal({"ann.lee@example.com", "bob@example.com"}, creators)
@@ -28,7 +29,7 @@ Public Class CommandTests
         Assert.Equal(Autodesk.Revit.UI.Result.Failed, run.Result)
         Assert.Contains("COBieCreatedBy", run.Message)
         Assert.Contains("COBieTypeSchedule", run.Message)
-        Assert.False(run.DialogShown)
+        Assert.Null(run.Dialog)
     End Sub
 
     <Fact>

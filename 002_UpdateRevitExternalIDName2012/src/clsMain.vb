@@ -43,8 +43,9 @@ Public Class clsMain
 
         Dim rvtTrans As New Transaction(rvtActiveDoc, "Update COBie parameter values")
         rvtTrans.Start()
-        Dim frm As New frmCOBie2ParamterValues
-        frm.ShowDialog()
+        Using frm As New frmCOBie2ParamterValues
+            frm.ShowDialog()
+        End Using
         rvtTrans.Commit()
         Return Result.Succeeded
     End Function
