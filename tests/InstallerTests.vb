@@ -3,8 +3,7 @@ Imports Xunit
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' Jobs 1 to 3 through the example host that stands in for InstallUtil. The paths that roll back
-' show modal messages and are run by hand (README).
+' Jobs 1 to 3 through the example host that stands in for InstallUtil.
 Public Class InstallerTests
     Private Const ManifestName As String = "Revit 2011 COBie V2_30 Updater.addin"
     Private ReadOnly installerPath As String = GetType(UpdateRevitExternalIDName2011_CA.Installer2).Assembly.Location
@@ -37,6 +36,29 @@ Public Class InstallerTests
             Assert.Equal("Update COBie V2.30 Parameters", addIn.<Text>.Value)
             Assert.Equal("AlwaysVisible", addIn.<VisibilityMode>.Value)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub InstallWithoutARevit2011ProductWarnsAndRollsBack()
+        Dim captions As New List(Of String)
+        Dim timer As New Timer With {.Interval = 20}
+        AddHandler timer.Tick, Sub()
+                                   For Each message As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                       captions.Add(message.Text)
+                                       message.Close()
+                                   Next
+                               End Sub
+        timer.Start()
+        For Each products As String In {"", "Revit2012=" & other2012}
+            Environment.SetEnvironmentVariable("REVIT_PRODUCTS", products)
+            captions.Clear()
+
+            Assert.Equal(1, InstallerHost.Main({installerPath}))
+
+            Assert.Equal("Installation problem", captions.First())
+            Assert.Empty(Directory.GetFiles(other2012))
+        Next
+        timer.Dispose()
     End Sub
 
     <Fact>

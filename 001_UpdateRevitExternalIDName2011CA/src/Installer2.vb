@@ -46,7 +46,7 @@ Imports Autodesk.RevitAddIns
         If RevitProductUtility.GetAllInstalledRevitProducts().Count < 1 Then
             MsgBox("Revit is not installed on this machine" & vbCrLf & "Install Revit 2011 and try again", MsgBoxStyle.Critical, "Installation problem")
             MsgBox("Rollback")
-            Me.Rollback(stateSaver)
+            Throw New InstallException("Revit is not installed on this machine")
 
         Else
 
@@ -62,7 +62,7 @@ Imports Autodesk.RevitAddIns
             If Not revitVersionOK Then
                 MsgBox("2011 version of Revit is not installed on this machine" & vbCrLf & "Install Revit 2011 product and try again", MsgBoxStyle.Critical, "Installation problem")
                 MsgBox("Rollback")
-                Me.Rollback(stateSaver)
+                Throw New InstallException("2011 version of Revit is not installed on this machine")
             End If
         End If
 
