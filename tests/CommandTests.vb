@@ -137,6 +137,36 @@ Public Class CommandTests
         Assert.Equal("Autodesk.Revit.DB.FamilySymbol", run.Value(502, "RevitTypeExtObject"))
     End Sub
 
+    ' The space lacks COBieCreatedBy and RevitExtObject, the desk and its type COBieDescription and
+    ' RevitTypeExtObject, and the door type has an OmniClass code without a description.
+    <Fact>
+    Public Sub UpdateSkipsElementsThatLackAParameter()
+        Dim model As String = CommandRun.SampleModel.Replace(" | OMNICLASS_DESCRIPTION=Doors, Frames", "")
+        For Each name As String In {"COBieCreatedBy", "RevitExtObject"}
+            model = model.Replace(name & " | Instance | String | Levels, Rooms, MEP Spaces,", name & " | Instance | String | Levels, Rooms,")
+        Next
+        For Each name As String In {"COBieDescription | Instance", "RevitTypeExtObject | Type"}
+            model = model.Replace(name & " | String | Doors, Furniture,", name & " | String | Doors,")
+        Next
+        Dim marks As Boolean() = Nothing
+        Dim run As New CommandRun(model,
+            Sub(frm)
+                CommandRun.Check(frm, "chkUpdateCreatedBy", "chkUpdateTypeCategory", "chkUpdateDescription", "chkOverwriteDescription", "chkUpdateRevitExtObject")
+                frm.Controls("cmbCreatedBy").Text = "carl@example.com"
+                CommandRun.Click(frm, "btnOK")
+                marks = {frm.Controls("createdByComplete").Visible, frm.Controls("cobieTypeCategoryComplete").Visible, frm.Controls("cobieDescriptionComplete").Visible,
+                         frm.Controls("revitExtObjectComplete").Visible, frm.Controls("ExtIdentifierComplete").Visible}
+            End Sub)
+
+        Assert.Equal({True, True, True, True, True}, marks)
+        Assert.Null(run.Element(301).get_Parameter("COBieCreatedBy"))
+        Assert.Equal("carl@example.com", run.Value(403, "COBieCreatedBy"))
+        Assert.Equal("23-30 10 00: ", run.Value(402, "COBieTypeCategory"))
+        Assert.Equal("Single flush door", run.Value(404, "COBieDescription"))
+        Assert.Equal("Autodesk.Revit.DB.FamilyInstance", run.Value(503, "RevitExtObject"))
+        Assert.Equal("502", run.Value(502, "RevitTypeExternalIDName"))
+    End Sub
+
     <Fact>
     Public Sub UpdateAlwaysWritesTheElementIdOrItsUniqueId()
         Dim byId As New CommandRun(CommandRun.SampleModel, Sub(frm) CommandRun.Click(frm, "btnOK"))

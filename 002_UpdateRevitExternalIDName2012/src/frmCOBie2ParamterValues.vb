@@ -178,8 +178,8 @@ Public Class frmCOBie2ParamterValues
             Dim rvtFI As FamilyInstance
             Dim description As String
             For Each rvtElem As Element In rvtELL
-                If chkOverwriteDescription.Checked = True _
-                   Or Trim(rvtElem.Parameter("COBieDescription").AsString) = "" Then
+                If rvtElem.Parameter("COBieDescription") Is Nothing OrElse chkOverwriteDescription.Checked = True _
+                   OrElse Trim(rvtElem.Parameter("COBieDescription").AsString) = "" Then
                     rvtFI = TryCast(rvtElem, FamilyInstance)
 
                     ' Levels, rooms, spaces and any other non-FamilyInstance element are skipped,
@@ -209,8 +209,8 @@ Public Class frmCOBie2ParamterValues
             ProgressBar1.Minimum = 1
             ProgressBar1.Maximum = rvtELL.Count + 1
             For Each rvtElem As Element In rvtELL
-                If chkOverwriteRevitExtObject.Checked = True _
-                    Or Trim(rvtElem.Parameter("RevitExtObject").AsString) = "" Then
+                If rvtElem.Parameter("RevitExtObject") Is Nothing OrElse chkOverwriteRevitExtObject.Checked = True _
+                    OrElse Trim(rvtElem.Parameter("RevitExtObject").AsString) = "" Then
                     ' The element's ToString text is stored as the object name.
                     rvtUtilities2012.writeValuetoParam(rvtElem, "RevitExtObject", rvtElem.ToString)
                 End If
@@ -222,8 +222,8 @@ Public Class frmCOBie2ParamterValues
             ProgressBar1.Minimum = 1
             ProgressBar1.Maximum = rvtELL.Count + 1
             For Each rvtElem As Element In rvtELL
-                If chkOverwriteRevitExtObject.Checked = True _
-                   Or Trim(rvtElem.Parameter("RevitTypeExtObject").AsString) = "" Then
+                If rvtElem.Parameter("RevitTypeExtObject") Is Nothing OrElse chkOverwriteRevitExtObject.Checked = True _
+                   OrElse Trim(rvtElem.Parameter("RevitTypeExtObject").AsString) = "" Then
                     rvtUtilities2012.writeValuetoParam(rvtElem, "RevitTypeExtObject", rvtElem.ToString)
                 End If
 
@@ -252,19 +252,18 @@ Public Class frmCOBie2ParamterValues
 
         rvtEL = rvtFamilyTypes
 
+        ic = 1
+        ProgressBar1.Minimum = 1
+        ProgressBar1.Maximum = rvtEL.Count + 1
         For Each rvtElem As Element In rvtEL
-
-            ic = 1
-            ProgressBar1.Minimum = 1
-            ProgressBar1.Maximum = rvtEL.Count + 1
 
             If radRevitID.Checked Then
                 i = rvtUtilities2012.writeElemIDtoParam(rvtElem, "RevitTypeExternalIDName")
             Else
                 i = rvtUtilities2012.writeElemGUIDtoParam(rvtElem, "RevitTypeExternalIDName")
-                ic += 1
-                ProgressBar1.Value = ic
             End If
+            ic += 1
+            ProgressBar1.Value = ic
 
         Next
 
@@ -283,7 +282,7 @@ Public Class frmCOBie2ParamterValues
         For Each rvtElem As Element In rvtElemList
             ' With overwrite off, only values that are blank after trimming are replaced, and
             ' non-blank values are kept.
-            If overwriteValue Or Trim(rvtElem.Parameter(paramName).AsString) = "" Then
+            If rvtElem.Parameter(paramName) Is Nothing OrElse overwriteValue OrElse Trim(rvtElem.Parameter(paramName).AsString) = "" Then
                 rvtUtilities2012.writeValuetoParam(rvtElem, paramName, paramValue)
             End If
             ic += 1

@@ -266,7 +266,7 @@ Public Class rvtUtilities2012
         Else
             Dim strCode As String = rvtFamilyElement.get_Parameter(BuiltInParameter.OMNICLASS_DESCRIPTION).AsString
             ' Commas in the description become colons, e.g. "Doors, Frames" gives "Doors: Frames".
-            Return formatOmniClassCode(strFamCat) & ": " & strCode.Replace(",", ":")
+            Return formatOmniClassCode(strFamCat) & ": " & Replace(strCode, ",", ":")
         End If
     End Function
 
@@ -294,8 +294,8 @@ Public Class rvtUtilities2012
     End Function
 
     ''' <summary>
-    ''' Returns 0 only when Set reports False. A missing parameter or an exception from Set still
-    ''' gives 1, so 1 does not prove a write. Set needs an open transaction.
+    ''' Returns 0 when Set reports False or throws. A missing parameter still gives 1, so 1 does
+    ''' not prove a write. Set needs an open transaction.
     ''' </summary>
     Public Shared Function writeValuetoParam(ByVal elem As Element, ByVal paramName As String,
                                              ByVal paramValue As String) As Integer
@@ -308,7 +308,7 @@ Public Class rvtUtilities2012
                 Else : Return 0
                 End If
             Catch ex As Exception
-
+                Return 0
             End Try
         End If
         Return 1
@@ -325,7 +325,7 @@ Public Class rvtUtilities2012
                 Else : Return 0
                 End If
             Catch ex As Exception
-
+                Return 0
             End Try
         End If
         Return 1
@@ -342,7 +342,7 @@ Public Class rvtUtilities2012
                 Else : Return 0
                 End If
             Catch ex As Exception
-
+                Return 0
             End Try
         End If
         Return 1
