@@ -72,7 +72,6 @@ Public Class rvtUtilities2012
                 End If
             End While
         Next
-        Dim p As String = "A"
     End Sub
 
     ''' <summary>
@@ -83,7 +82,7 @@ Public Class rvtUtilities2012
         Dim uNames As New Dictionary(Of String, String)
         Dim rvtAllModelElems As List(Of Element) = getAllModelElements(clsMain.dictParams.Item(paramName))
         For Each element As Element In rvtAllModelElems
-            Dim rvtParam As Parameter = element.get_Parameter(clsMain.dictParams.Item(paramName).Definition.Name.ToString)
+            Dim rvtParam As Parameter = element.get_Parameter(clsMain.dictParams.Item(paramName).Definition.Name)
             If Not rvtParam Is Nothing Then
                 Dim uName As String = LCase(Trim(element.get_Parameter(paramName).AsString))
                 If uName <> "" Then
@@ -143,9 +142,9 @@ Public Class rvtUtilities2012
             FilteredElementCollector = Filtered_Collector. _
              OfClass(GetType(FamilySymbol)). _
              WherePasses(filter)
-        Dim SpaceElements As IList(Of Element) = _
+        Dim FamilyTypeElements As IList(Of Element) = _
             FamSymbols_Filtered_Collector.ToElements()
-        Return SpaceElements
+        Return FamilyTypeElements
     End Function
 
     Public Shared Function GetElementsOfType( _
@@ -176,8 +175,8 @@ Public Class rvtUtilities2012
         Dim roomFilter As Architecture.RoomFilter = New Architecture.RoomFilter()
         Dim Filtered_Collector As New FilteredElementCollector(clsMain.rvtActiveDoc)
         Filtered_Collector.WherePasses(roomFilter)
-        Dim SpaceElements As IList(Of Element) = Filtered_Collector.ToElements()
-        Return SpaceElements
+        Dim RoomElements As IList(Of Element) = Filtered_Collector.ToElements()
+        Return RoomElements
     End Function
 
     Public Shared Function getSpaces() As IList(Of Element)
@@ -193,7 +192,6 @@ Public Class rvtUtilities2012
     ''' Each item must be a FamilySymbol, because it is converted on the call below.
     ''' </summary>
     Public Shared Function getFamilyInstancesfromListOfTypes(ByVal rvtFamilySymbols As IList(Of Element)) As IList(Of Element)
-        Dim lstElement As New List(Of Element)
         Dim rvtInstances As New List(Of Element)
         For Each rvtSymb As Element In rvtFamilySymbols
             rvtInstances.AddRange(getFamilyInstancesByFamilySymbolIList(rvtSymb))
@@ -217,8 +215,7 @@ Public Class rvtUtilities2012
         End If
 
         ' This Where runs in memory over every element of targetType, not as a Revit filter.
-        Dim instances = allInstances.Where(Function(element) element.get_Parameter(CType(-1002000, BuiltInParameter)).AsElementId.Equals(idType)). _
-            Select(Function(element) element)
+        Dim instances = allInstances.Where(Function(element) element.get_Parameter(CType(-1002000, BuiltInParameter)).AsElementId.Equals(idType))
 
         Return instances.ToList
     End Function
@@ -235,7 +232,6 @@ Public Class rvtUtilities2012
         Dim filter2 As New ElementParameterFilter(rvtFr, False)
         Dim OrFilter1 As New LogicalOrFilter(filter1, filter2)
 
-        Dim evaluator2 As FilterStringRuleEvaluator = New FilterStringEquals()
         rvtFr2 = New FilterStringRule(rvtParamVPr2, evaluator, "", False)
         Dim filter1b As New ElementParameterFilter(rvtFr2, True)
         Dim filter2b As New ElementParameterFilter(rvtFr2, False)
@@ -302,8 +298,8 @@ Public Class rvtUtilities2012
         Dim rvtParam As Parameter = elem.get_Parameter(paramName)
         If Not rvtParam Is Nothing Then
             Try
-                Dim uu As Boolean = rvtParam.Set(paramValue)
-                If uu Then
+                Dim valueSet As Boolean = rvtParam.Set(paramValue)
+                If valueSet Then
                     Return 1
                 Else : Return 0
                 End If
@@ -319,8 +315,8 @@ Public Class rvtUtilities2012
         If Not rvtParam Is Nothing Then
             Try
                 ' Stores the numeric element Id as text.
-                Dim uu As Boolean = rvtParam.Set(elem.Id.IntegerValue.ToString)
-                If uu Then
+                Dim valueSet As Boolean = rvtParam.Set(elem.Id.IntegerValue.ToString)
+                If valueSet Then
                     Return 1
                 Else : Return 0
                 End If
@@ -336,8 +332,8 @@ Public Class rvtUtilities2012
         If Not rvtParam Is Nothing Then
             Try
                 ' UniqueId stays the same for the element across sessions, unlike the numeric Id.
-                Dim uu As Boolean = rvtParam.Set(elem.UniqueId.ToString)
-                If uu Then
+                Dim valueSet As Boolean = rvtParam.Set(elem.UniqueId)
+                If valueSet Then
                     Return 1
                 Else : Return 0
                 End If
