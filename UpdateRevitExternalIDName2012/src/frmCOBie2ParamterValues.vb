@@ -91,12 +91,6 @@ Public Class frmCOBie2ParamterValues
     End Sub
     Public Sub updateValues()
 
-        Dim rvtApp As ApplicationServices.Application = clsMain.rvtApp
-        Dim rvtUIApp As UIApplication = clsMain.rvtUIApp
-        Dim rvtActiveDoc As Document
-        Dim rvtUIActiveDoc As UIDocument = rvtUIApp.ActiveUIDocument
-        rvtActiveDoc = rvtUIActiveDoc.Document
-
         Dim i As Integer
 
         ProgressBar1.Visible = True
@@ -113,13 +107,7 @@ Public Class frmCOBie2ParamterValues
         rvtFamilyInstances = rvtUtilities2012.getFamilyInstancesfromListOfTypes(rvtFamilyTypes)
         rvtAllInstanceElements.AddRange(rvtFamilyInstances)
         Dim ic As Integer = 1
-        Dim roundfirst As Boolean = False
 
-        Dim cobieParamFound As Boolean
-        Dim rowParamFound As Integer = 0
-        Dim colParamFound As Integer = 0
-        
-       
         ' Each field writes the instance parameter on levels, rooms, spaces and instances, then
         ' the Type parameter on family types, with one shared overwrite flag.
         If chkUpdateCreatedBy.Checked Then 'COBieCreatedBy
@@ -275,7 +263,6 @@ Public Class frmCOBie2ParamterValues
     Private Function updateCobieParam(ByVal paramName As String, ByVal paramValue As String, _
                                        ByVal overwriteValue As Boolean, _
                                        ByVal rvtElemList As IList(Of Element)) As Boolean
-        Dim rvtApp As ApplicationServices.Application = clsMain.rvtApp
         Dim ic As Integer = 1
         ProgressBar1.Minimum = 1
         ProgressBar1.Maximum = rvtElemList.Count + 1
