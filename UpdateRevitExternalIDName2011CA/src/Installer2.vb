@@ -110,16 +110,11 @@ Imports Autodesk.RevitAddIns
 
             Dim manifest As New Autodesk.RevitAddIns.RevitAddInManifest
 
-            Dim addInApp As New RevitAddInApplication("ExternalApplication",
-                                                      addinInfo.FullName,
-                                                      Guid.NewGuid,
-                                                      "Revit.SDK.Samples.ExternalComandRegistration.CS.ExternalApplicationClass")
-
             ' The command id is fixed, so every reinstall registers the same command.
-            Dim cmdId3 As New Guid("{37967784-0731-454d-b6d6-054f2f340ede}")
+            Dim cmdId As New Guid("{37967784-0731-454d-b6d6-054f2f340ede}")
 
             Dim addInCommand As New RevitAddInCommand(addinInfo.FullName,
-                                  cmdId3,
+                                  cmdId,
                                   "UpdateRevitExternalIDName2011.UpdateRevitExternalIDName")
             With addInCommand
                 .Text = "Update COBie V2.30 Parameters"

@@ -32,11 +32,6 @@ Namespace Autodesk.RevitAddIns
         End Function
     End Class
 
-    Public Class RevitAddInApplication
-        Public Sub New(ByVal name As String, ByVal assembly As String, ByVal addInId As Guid, ByVal fullClassName As String)
-        End Sub
-    End Class
-
     Public Class RevitAddInCommand
         Private ReadOnly addInId As Guid
         Private ReadOnly fullClassName As String
